@@ -9,7 +9,6 @@ Imports System.Text.RegularExpressions
 Partial Public Class frm_main
     Inherits System.Windows.Forms.Form
 
-    Public time_index As Integer
 
     ''' <summary>
     ''' Every Case falls through to the shared Page += 1 at the end. Branches that need another
@@ -301,6 +300,14 @@ Partial Public Class frm_main
 
         End Try
     End Sub
+
+    ''' <summary>
+    ''' The number (NAS_NO) of the device selected in lvwNAS; the first device when no row is selected.
+    ''' </summary>
+    Private Function Check_Select_NAS() As Integer
+        If lvwNAS.SelectedItems.Count = 0 Then Return 0
+        Return CInt(lvwNAS.SelectedItems(0).Text) - 1
+    End Function
 
     ''' <summary>
     ''' Unlike Button_next, each Case here adjusts Page itself.

@@ -272,6 +272,28 @@ Partial Public Class frm_main
         Timer10.Enabled = True
         ThreadUpload.Start()
     End Sub
+    ''' <summary>
+    ''' Uploads every file of the Firmware folder to the device through N12FTP, then lists the
+    ''' device's folder. True only when each uploaded file stands there.
+    ''' </summary>
+    Public Function UploadFile() As Boolean
+        Try
+            Dim files() As String = IO.Directory.GetFiles(path & "/Firmware")
+            If files.Length = 0 Then Return False
+            N12FTP = New clsFTP(str_ip, attr_Account, attr_Password)
+            For Each strFile As String In files
+                N12FTP.Upload(strFile)
+            Next
+            Dim list As DirList = N12FTP.GetDirList()
+            For Each strFile As String In files
+                If Not list.Exists(IO.Path.GetFileName(strFile)) Then Return False
+            Next
+            Return True
+        Catch ex As Exception
+            Console.WriteLine(ex.Message)
+            Return False
+        End Try
+    End Function
     Public Sub start_upload()
         Try
             If UploadFile() Then
@@ -519,6 +541,15 @@ Partial Public Class frm_main
             MsgBox(typeIP & " " & MyResMgr.GetString("FormatIncorrect"))
             Return True
         End Try
+    End Function
+    ''' <summary>
+    ''' Like ChkIP, True when the text is bad: each DNS entry, one a line, must pass ChkIP.
+    ''' </summary>
+    Function ChkDNS(ByVal strDNS As String) As Boolean
+        For Each strIp As String In strDNS.Split(New String() {vbCrLf, vbLf, vbCr}, StringSplitOptions.None)
+            If ChkIP(MyResMgr.GetString("DNS"), strIp) Then Return True
+        Next
+        Return False
     End Function
 #End Region
 

@@ -5,7 +5,6 @@ Imports System.Threading
 Partial Public Class frm_main
     Inherits System.Windows.Forms.Form
 
-    Public time_wait As Integer
 
 
     ''' <summary>

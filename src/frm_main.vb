@@ -9,7 +9,6 @@ Imports System.Drawing.Font
 Imports System.IO
 Imports System.Resources
 Imports System.Threading.Thread
-Imports System.Windows.Forms.PaintEventHandler
 
 
 Partial Public Class frm_main
