@@ -203,6 +203,7 @@ Module setup_wizard
 
     'ODM code
     Public show_SN As Boolean = False
+    Public strBroadcastIP As String
     Public Wizard_Version As String = "1.2.0"
     Public Version_Build As String = "111201"
 
@@ -248,6 +249,7 @@ Module setup_wizard
         Dim Model5200 As Object
         Dim Model1200 As Object
         Dim Model3200 As Object
+        Dim BroadcastIP As Object
         Try
 
             Dim rk As RegistryKey = Registry.LocalMachine
@@ -267,6 +269,7 @@ Module setup_wizard
             Model5200 = rks2.GetValue("Model5200")
             Model1200 = rks2.GetValue("Model1200")
             Model3200 = rks2.GetValue("Model3200")
+            BroadcastIP = rks2.GetValue("BroadcastIP")
 
             rk.Close()
 
@@ -306,6 +309,10 @@ Module setup_wizard
             If Not Model3200 Is Nothing Then
                 strModel3200 = Model3200.ToString
                 aryModel3200 = strModel3200.Split(",")
+            End If
+
+            If Not BroadcastIP Is Nothing Then
+                strBroadcastIP = BroadcastIP.ToString
             End If
 
             If strManufacturer = skill Then
@@ -1204,7 +1211,7 @@ Module setup_wizard
         End Try
     End Sub
 
-    Public Function AttrMap(ByVal AttrName() As Byte) As Short
+    Public Function AttrMap(ByVal AttrName() As Byte) As Integer
 
         Try
             AttrMap = BitConverter.ToInt16(AttrName, 0)
