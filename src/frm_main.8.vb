@@ -34,6 +34,8 @@ Partial Public Class frm_main
                 dlg1.Dispose()
             End If
             init()
+            ' Discovery goes to the address set as BroadcastIP, when the settings hold one.
+            If strBroadcastIP <> "" Then GLOIP = IPAddress.Parse(strBroadcastIP)
 
             Button_next.Enabled = False
             Button_reload.Enabled = False
@@ -81,19 +83,19 @@ Partial Public Class frm_main
         ' Every image comes from the Resource folder under path. The Icon constructor and
         ' Image.FromFile throw when a file is missing, which aborts the rest of init.
         ' Image.FromFile also keeps the file open while the image is in use.
-        Me.Icon = New Icon(path & "\Resource\setup.ico")
+        Me.Icon = New Icon(path & "/Resource/setup.ico")
 
 
         Me.Text = strManufacturer + " " + MyResMgr.GetString("SetupWizard")
 
         'set background picture
-        Me.BackgroundImage = Image.FromFile(path + "\Resource\bg.main.png")
+        Me.BackgroundImage = Image.FromFile(path + "/Resource/bg.main.png")
 
         'load image
-        pic_line = Image.FromFile(path + "\Resource\line.png")
-        pic_bg_c251x180 = Image.FromFile(path + "\Resource\bg.c251x180.png")
-        pic_bg_c251x251 = Image.FromFile(path + "\Resource\bg.c251x251.png")
-        pic_bg_c251x280 = Image.FromFile(path + "\Resource\bg.c251x280.png")
+        pic_line = Image.FromFile(path + "/Resource/line.png")
+        pic_bg_c251x180 = Image.FromFile(path + "/Resource/bg.c251x180.png")
+        pic_bg_c251x251 = Image.FromFile(path + "/Resource/bg.c251x251.png")
+        pic_bg_c251x280 = Image.FromFile(path + "/Resource/bg.c251x280.png")
 
         'Set Panel background
         Me.PictureBox1.Image = pic_line
@@ -107,8 +109,8 @@ Partial Public Class frm_main
 
 
         'picture load
-        pic_dark = Image.FromFile(path + "\Resource\radio.dark.png")
-        pic_light = Image.FromFile(path + "\Resource\radio.light.png")
+        pic_dark = Image.FromFile(path + "/Resource/radio.dark.png")
+        pic_light = Image.FromFile(path + "/Resource/radio.light.png")
 
         ' The dark marker lies over the light dots to show the current step, starting on step 1.
         Me.Pic_deep.Image = pic_dark
@@ -141,13 +143,13 @@ Partial Public Class frm_main
         Me.step_upgrade.Visible = False
         Me.stepN12.Visible = False
 
-        pic_btn = Image.FromFile(path + "\Resource\btn.png")
+        pic_btn = Image.FromFile(path + "/Resource/btn.png")
         Me.Button_apply.BackgroundImage = pic_btn
         Me.Button_End.BackgroundImage = pic_btn
         Me.Button_next.BackgroundImage = pic_btn
         Me.Button_prev.BackgroundImage = pic_btn
         Me.Button_reload.BackgroundImage = pic_btn
-        pic_btn2 = Image.FromFile(path + "\Resource\btn2.png")
+        pic_btn2 = Image.FromFile(path + "/Resource/btn2.png")
         Me.Button_donext.BackgroundImage = pic_btn2
         Me.Button_ie.BackgroundImage = pic_btn2
         Me.Button_bw.BackgroundImage = pic_btn2

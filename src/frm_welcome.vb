@@ -26,7 +26,7 @@ Public Class frm_welcome
             If time_count > 60 Then
                 ' Form.ActiveForm is Nothing when another application has focus. The Catch absorbs
                 ' that, and the next tick tries again.
-                Form.ActiveForm.Hide()
+                Form.ActiveForm.Close()
             End If
         Catch ex As Exception
             Exit Sub
@@ -34,11 +34,11 @@ Public Class frm_welcome
     End Sub
 
     Private Sub Button1_Click(ByVal sender As System.Object, ByVal e As System.EventArgs)
-        Form.ActiveForm.Hide()
+        Form.ActiveForm.Close()
     End Sub
 
     Private Sub Button1_Click_1(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button1.Click
-        Form.ActiveForm.Hide()
+        Form.ActiveForm.Close()
     End Sub
 
     Private Sub frm_welcome_Load(ByVal sender As Object, ByVal e As System.EventArgs) Handles MyBase.Load
@@ -46,14 +46,14 @@ Public Class frm_welcome
         ' The culture must be set before the GetString calls below so they pick up the localized
         ' strings.
         Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo(setup_wizard.strLocalization)
-        Me.PictureBox1.Image = Image.FromFile(path & "\Resource\bg.welcome.png")
+        Me.PictureBox1.Image = Image.FromFile(path & "/Resource/bg.welcome.png")
         Me.Text = MyResMgr.GetString("Welcome")
         Me.Button1.Text = MyResMgr.GetString("START")
         If setup_wizard.strManufacturer = "MeldeDex" Then
             Me.Button1.ForeColor = Color.FromArgb(68, 67, 67)
-            Me.Button1.BackgroundImage = Image.FromFile(path & "\Resource\btn.w.png")
+            Me.Button1.BackgroundImage = Image.FromFile(path & "/Resource/btn.w.png")
         Else
-            Me.Button1.BackgroundImage = Image.FromFile(path & "\Resource\btn.png")
+            Me.Button1.BackgroundImage = Image.FromFile(path & "/Resource/btn.png")
         End If
 
     End Sub
