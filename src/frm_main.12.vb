@@ -314,6 +314,31 @@ Partial Public Class frm_main
 
         End Try
     End Sub
+    ''' <summary>
+    ''' Counts the reboot wait that page7 starts, one tick at a time, then enables Start browser.
+    ''' </summary>
+    Private Sub Timer12_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer12.Tick
+        Try
+            Dim Percent As Integer
+
+            time_index = time_index + 1
+            Percent = time_index / time_wait * 100
+            ProgressBarCount.Value = Percent
+            ProgressBar(PBXCount, 0, 100, ProgressBarCount.Value, True, HorizontalAlignment.Center, True)
+            If time_index >= time_wait Then
+                time_index = 0
+                Timer12.Enabled = False
+                Button_ie.Enabled = True
+            End If
+        Catch ex As Exception
+
+        End Try
+    End Sub
+    ' The label beside "Initialize new system" chooses it and makes "Erase HDD Data" available.
+    Private Sub LbN12UpAll_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles LbN12UpAll.Click
+        rdxN12UpAll.Checked = True
+        cbxN12UserData.Enabled = True
+    End Sub
     Private Sub lvwNAS_Click(ByVal sender As Object, ByVal e As System.EventArgs) Handles lvwNAS.Click
         Try
             ' Next and the browser button are enabled only after discovery progress has reached

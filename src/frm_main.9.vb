@@ -156,15 +156,30 @@ Partial Public Class frm_main
         ThreadReceive.Start()
     End Sub
     Private Sub Button_ie_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_ie.Click
+        StartBrowser(IPBox.Text)
+    End Sub
+
+    ' The discovery step's StartBrowser opens the page of the device selected in the list.
+    Private Sub Button_bw_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_bw.Click
+        StartBrowser(lvwNAS.Items(Check_Select_NAS()).SubItems(IIf(show_SN, 3, 2)).Text)
+    End Sub
+
+    Private Sub Button_End_Click(ByVal sender As System.Object, ByVal e As System.EventArgs) Handles Button_End.Click
+        ' A receive thread may still be waiting, so the whole program is ended.
+        End
+    End Sub
+
+    ' Opens the device's web page at this address in the browser and ends the program.
+    Private Sub StartBrowser(ByVal strIP As String)
         Try
             Dim myProcess As System.Diagnostics.Process = New System.Diagnostics.Process
             myProcess.StartInfo.FileName = "Iexplore"
             If httpenable = 1 Then ' http://
                 ' Quotes are stripped from the typed address so that it cannot break the quoted
                 ' URL argument.
-                myProcess.StartInfo.Arguments = """http://" & Replace(IPBox.Text, """", "") & ":" & httport & "/"""
+                myProcess.StartInfo.Arguments = """http://" & Replace(strIP, """", "") & ":" & httport & "/"""
             Else  'https://
-                myProcess.StartInfo.Arguments = """https://" & Replace(IPBox.Text, """", "") & ":" & httpsport & "/"""
+                myProcess.StartInfo.Arguments = """https://" & Replace(strIP, """", "") & ":" & httpsport & "/"""
             End If
             myProcess.StartInfo.CreateNoWindow = True
             myProcess.Start()
