@@ -13,30 +13,40 @@ Public Module Harness
     Public Messages As New List(Of String)
     Public Answer As DialogResult = DialogResult.OK
     Public FtpRoot As String
+    Public Strings As New Resources.ResourceManager("SetupWizard.LocStrings", GetType(frm_main).Assembly)
     Private Devices As Process
     Private Watcher As System.Windows.Forms.Timer
 
-    ' Started as a program, the test assembly plays one scenario that ends the wizard's process.
+    ' Started as a program by a test, the test assembly plays a job that ends the wizard's process.
     Public Function Main(ByVal args() As String) As Integer
-        StartDevices()
-        Try
-            Select Case args(0)
-                Case "StartBrowser"
-                    Discover()
-                    SelectDevice("N5200-Office")
-                    Click("Button_bw")
-                Case "Complete"
-                    Login("N5200-Office", "admin52")
-                    Click("Button_next")
-                    Click("Button_apply")
-                    WaitFor(Function() Ctl(Of Button)("Button_End").Enabled)
-                    Click(args(1))
-            End Select
-            WaitFor(Function() False, 5)
-        Finally
-            StopDevices()
-        End Try
+        Select Case args(0)
+            Case "StartBrowser"
+                Discover()
+                SelectDevice("N5200-Office")
+                Click("Button_bw")
+            Case "Complete"
+                Login("N5200-Office", "admin52")
+                Click("Button_next")
+                Click("Button_apply")
+                WaitFor(Function() Ctl(Of Button)("Button_End").Enabled)
+                Click(args(1))
+        End Select
+        WaitFor(Function() False, 5)
         Return 2
+    End Function
+
+    ' Plays a job in a child process with the browser stand-in on PATH; returns what the browser got.
+    Public Function Play(ByVal ParamArray args() As String) As String
+        Dim log As String = Path.GetTempFileName()
+        Dim info As New ProcessStartInfo("mono", "SetupWizard.Tests.exe " & String.Join(" ", args))
+        info.UseShellExecute = False
+        info.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory
+        info.EnvironmentVariables("IEXPLORE_LOG") = log
+        info.EnvironmentVariables("PATH") = RepoPath("stubs") & ":" & Environment.GetEnvironmentVariable("PATH")
+        Dim child As Process = Process.Start(info)
+        Assert.That(child.WaitForExit(90000), "the program did not end")
+        Assert.That(child.ExitCode, [Is].EqualTo(0))
+        Return File.ReadAllText(log).Trim()
     End Function
 
     Public Function RepoPath(ByVal name As String) As String

@@ -1,0 +1,92 @@
+' The jobs, through frm_main as Main joins it, against the device stand-in.
+<TestFixture, Apartment(Threading.ApartmentState.STA)>
+Public Class JobTests
+
+    <SetUp>
+    Public Sub StartDevicesBeforeEach()
+        StartDevices()
+    End Sub
+
+    <TearDown>
+    Public Sub CloseAfterEach()
+        CloseWizard()
+        StopDevices()
+    End Sub
+
+    <Test>
+    Public Sub StartShowsTheMainWindowAfterTheWelcome()
+        OpenWizard()
+        Assert.That(Application.OpenForms.OfType(Of frm_welcome).Any(Function(f) f.Visible), [Is].False)
+        Assert.That(Wizard.Visible)
+        Assert.That(Wizard.Text, [Is].EqualTo("CalmeTro Setup Wizard"))
+        Assert.That({Wizard.lbStep1, Wizard.lbStep2, Wizard.lbStep3, Wizard.lbStep4, Wizard.lbStep5, Wizard.lbStep6, Wizard.lbStep7}.Select(Function(l) l.Text),
+                    [Is].EqualTo({"DeviceDiscovery", "LoginSystem", "NetworkConfiguration", "EnableService", "HardDisksSetup", "ChangePassword", "Complete"}.Select(Function(k) Strings.GetString(k))))
+        Assert.That(Wizard.lbWzVersion.Text, Does.Contain("1.2.0"))
+        Assert.That(Wizard.lvwNAS.Columns.Count, [Is].EqualTo(11))
+        Assert.That(Wizard.Panel1_discover.Visible)
+    End Sub
+
+    <Test>
+    Public Sub DiscoveryListsEachDeviceOnceWithItsValues()
+        Discover()
+        Assert.That(Rows().Select(Function(r) r.SubItems(1).Text), [Is].EquivalentTo({"N5200-Office", "N4100-Backup", "N1200-Home", "NE12-Empty"}))
+        Dim row As ListViewItem = Rows().First(Function(r) r.SubItems(1).Text = "N4100-Backup")
+        Assert.That(row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(2).Select(Function(s) s.Text),
+                    [Is].EqualTo({"192.168.1.41", "00-14-FD-41-00-02", "192.168.1.1", "255.255.255.0", "192.168.1.255", "192.168.1.1 , 192.168.1.2", "LAN1", "N4100", "2.01.05"}))
+        ' With several devices, Next waits for a row to be chosen.
+        Assert.That(Wizard.Button_next.Enabled, [Is].False)
+        SelectDevice("N4100-Backup")
+        Assert.That(Wizard.Button_next.Enabled)
+
+        Click("Button_reload")
+        Assert.That(Wizard.Button_reload.Enabled, [Is].False)
+        Assert.That(WaitFor(Function() Wizard.Button_reload.Enabled))
+        Assert.That(Rows().Count, [Is].EqualTo(4))
+    End Sub
+
+    <Test>
+    Public Sub LoginRefusesAnEmptyAndAWrongPassword()
+        Login("N4100-Backup", "")
+        Assert.That(Messages, [Is].EqualTo({Strings.GetString("Please input password")}))
+        Assert.That(Wizard.Panel2_login.Visible)
+
+        Messages.Clear()
+        Wizard.txtUserPWD.Text = "wrong"
+        Click("Button_next")
+        Assert.That(WaitFor(Function() Messages.Count > 0))
+        Assert.That(Messages, [Is].EqualTo({Strings.GetString("IncorrectPassword")}))
+        Assert.That(Wizard.Panel2_login.Visible And Wizard.Button_next.Enabled)
+        Assert.That(Page, [Is].EqualTo(2))
+    End Sub
+
+    <Test>
+    Public Sub LoginFillsTheNetworkStepFromTheDevice()
+        Login("N4100-Backup", "admin41")
+        Assert.That(Wizard.Panel3_network.Visible)
+        Assert.That(Wizard.tbNasName.Text, [Is].EqualTo("N4100-Backup"))
+        Assert.That({Wizard.IPBox.Text, Wizard.MaskBox.Text, Wizard.GWBox.Text}, [Is].EqualTo({"192.168.1.41", "255.255.255.0", "192.168.1.1"}))
+        Assert.That(Wizard.DNSBox.Lines, [Is].EqualTo({"192.168.1.1", "192.168.1.2"}))
+        Assert.That(Wizard.rbtnfip.Checked)
+        Assert.That(Wizard.tvHD.Nodes.Count, [Is].EqualTo(3))
+        Assert.That(Wizard.tvHD.Nodes(0).Nodes(0).Text, [Is].EqualTo(Strings.GetString("Size") & " : 250 GB"))
+    End Sub
+
+    <Test>
+    Public Sub StartBrowserOnDiscoveryOpensTheSelectedDevicesPageAndEnds()
+        Assert.That(Play("StartBrowser"), [Is].EqualTo("http://192.168.1.52:80/"))
+    End Sub
+
+    <Test>
+    Public Sub EndEndsTheProgram()
+        Assert.That(Play("Complete", "Button_End"), [Is].Empty)
+    End Sub
+
+    <Test>
+    Public Sub TheLabelBesideInitializeChoosesItAndOffersErase()
+        Login("N1200-Home", "admin12")
+        Assert.That(Wizard.Panel_N12_Check.Visible)
+        Assert.That(Wizard.cbxN12UserData.Enabled, [Is].False)
+        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Wizard.LbN12UpAll, {EventArgs.Empty})
+        Assert.That(Wizard.rdxN12UpAll.Checked And Wizard.cbxN12UserData.Enabled)
+    End Sub
+End Class
