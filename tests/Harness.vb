@@ -26,6 +26,8 @@ Public Module Harness
                 Click("Button_bw")
             Case "Complete"
                 Login("N5200-Office", "admin52")
+                Wizard.rbtnfip.PerformClick()
+                Wizard.IPBox.Text = "192.168.1.152"
                 Click("Button_next")
                 Click("Button_apply")
                 WaitFor(Function() Ctl(Of Button)("Button_End").Enabled)
@@ -63,8 +65,7 @@ Public Module Harness
         info.UseShellExecute = False
         info.RedirectStandardOutput = True
         Devices = Process.Start(info)
-        Do Until Devices.StandardOutput.ReadLine() = "ready"
-        Loop
+        Assert.That(Devices.StandardOutput.ReadLine(), [Is].EqualTo("ready"))
     End Sub
 
     Public Sub StopDevices()
@@ -80,6 +81,8 @@ Public Module Harness
         key.Close()
         ' A new process starts with these empty.
         NAS_NO = 0
+        Array.Clear(packet_key, 0, 8)
+        Array.Clear(packet_key_mod8, 0, 8)
         For Each table As Hashtable In {discover_hash, rec_hash, mac_hash, smac_hash, hd_hash, set_hash}
             table.Clear()
         Next

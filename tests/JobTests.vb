@@ -89,4 +89,48 @@ Public Class JobTests
         GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Wizard.LbN12UpAll, {EventArgs.Empty})
         Assert.That(Wizard.rdxN12UpAll.Checked And Wizard.cbxN12UserData.Enabled)
     End Sub
+
+    <Test>
+    Public Sub StartBrowserOnTheCompletePageOpensTheNewAddressAndEnds()
+        Assert.That(Play("Complete", "Button_ie"), [Is].EqualTo("http://192.168.1.152:80/"))
+    End Sub
+
+    ' Jobs 5 to 9 on the device with three disks and no RAID, then its changes seen again.
+    <Test>
+    Public Sub NetworkServicesRaidAndPasswordAreAppliedToTheDevice()
+        Login("N4100-Backup", "admin41")
+        Wizard.tbNasName.Text = "Vault-41"
+        Wizard.IPBox.Text = "192.168.1.141"
+        Click("Button_next")
+        Assert.That(Wizard.Panel4_service.Visible)
+        Assert.That(Wizard.cbxitune.Visible, [Is].False)
+        Wizard.cbxFtp.Checked = True
+        Click("Button_next")
+        Assert.That(Wizard.Panel5_hd.Visible)
+        Assert.That({Wizard.rdxJBOD, Wizard.rdxRaid0, Wizard.rdxRaid1, Wizard.rdxRaid5}.All(Function(r) r.Visible And r.Enabled))
+        Wizard.rdxRaid5.Checked = True
+        Click("Button_next")
+        Assert.That(Messages, [Is].EqualTo({Strings.GetString("Are you sure")}))
+        Assert.That(Wizard.Panel6_changepw.Visible)
+        Wizard.txSetPW.Text = "vault-pw"
+        Wizard.txCfPW.Text = "vault-pw"
+        Messages.Clear()
+        Click("Button_apply")
+        Assert.That(WaitFor(Function() Messages.Count > 0, 60), "no summary")
+        Dim success As String = " : " & Strings.GetString("Success")
+        Assert.That(Messages(0), [Is].EqualTo(String.Join(vbCr, {"SetupNetwork", "SetupService", "SetupRAID", "SetupPassword"}.Select(Function(k) Strings.GetString(k) & success))))
+        Assert.That(WaitFor(Function() Wizard.Panel7_complete.Visible), "no complete page")
+
+        Click("Button_donext")
+        Assert.That(WaitFor(Function() Wizard.Button_reload.Enabled), "no new discovery")
+        Dim row As ListViewItem = Rows().First(Function(r) r.SubItems(2).Text = "192.168.1.141")
+        Assert.That(row.SubItems(1).Text, [Is].EqualTo("Vault-41"))
+        CloseWizard()
+        Login("Vault-41", "admin41")
+        Assert.That(Messages, [Is].EqualTo({Strings.GetString("IncorrectPassword")}))
+        CloseWizard()
+        Login("Vault-41", "vault-pw")
+        Assert.That(Wizard.Panel3_network.Visible, "new password refused")
+        Assert.That(Wizard.Str_raid_type, [Is].EqualTo("5"))
+    End Sub
 End Class

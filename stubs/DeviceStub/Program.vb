@@ -153,7 +153,10 @@ Module Program
         Dim key = req.Skip(8).Take(8).ToArray()
         Dim attr = Attrs(Rotate(req.Skip(20).Take(BitConverter.ToInt32(req, 16)).ToArray(), key, False))
         Dim target = New IPEndPoint(sender, 11001)
+        ' Like a device on a network, it answers a moment later: the wizard turns to its next page
+        ' only after it has sent a request, and reads an answer on the page it finds.
         Dim reply = Sub(payload As Byte())
+                        If req(0) <> 1 OrElse req(1) <> 1 Then Threading.Thread.Sleep(200)
                         Dim f = Frame({req(0), CByte(req(1) + 1)}, sender.GetAddressBytes(), key, payload)
                         Udp.Send(f, f.Length, target)
                     End Sub
