@@ -133,4 +133,59 @@ Public Class JobTests
         Assert.That(Wizard.Panel3_network.Visible, "new password refused")
         Assert.That(Wizard.Str_raid_type, [Is].EqualTo("5"))
     End Sub
+
+    ' Job 11: initialise, then network and password, format, firmware over FTP, install, reboot wait.
+    <Test>
+    Public Sub Model1200IsInitialisedFormattedUpgradedAndRebooted()
+        timewait_reboot = 3
+        Dim firmware As String = IO.Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "Firmware")
+        IO.Directory.CreateDirectory(firmware)
+        IO.File.WriteAllText(IO.Path.Combine(firmware, "n1200.img"), "image")
+        Try
+            Login("N1200-Home", "admin12")
+            Assert.That(Wizard.Panel_N12_Check.Visible And Wizard.rdxN12Conf.Checked)
+            Wizard.rdxN12UpAll.Checked = True
+            Click("Button_next")
+            Assert.That(Messages, [Is].EqualTo({Strings.GetString("Need same segment")}))
+            Assert.That(WaitFor(Function() Wizard.Label_Msg.Text = Strings.GetString("Initialization succeeded")), "no initialisation")
+            Assert.That(Wizard.Panel3_network.Visible)
+            Click("Button_next")
+            Assert.That(Wizard.Panel6_changepw.Visible)
+            Wizard.txSetPW.Text = "home-pw"
+            Wizard.txCfPW.Text = "home-pw"
+            Messages.Clear()
+            Click("Button_apply")
+            Assert.That(WaitFor(Function() Messages.Count = 2, 60), "no installation")
+            Assert.That(Wizard.Button_ie.Enabled, [Is].False)
+            Assert.That(WaitFor(Function() Wizard.Button_ie.Enabled), "Start browser not enabled after the reboot wait")
+            Assert.That(Messages, [Is].EqualTo({
+                Strings.GetString("SetupNetwork") & " : " & Strings.GetString("Pass") & vbCr & Strings.GetString("SetupPassword") & " : " & Strings.GetString("Success"),
+                String.Format(Strings.GetString("Installation Succeeded! Please wait for {0} to reboot"), "N1200-Home")}))
+            Assert.That(IO.File.Exists(IO.Path.Combine(FtpRoot, "N1200-Home", "n1200.img")))
+        Finally
+            IO.Directory.Delete(firmware, True)
+            timewait_reboot = 100
+        End Try
+    End Sub
+
+    <Test>
+    Public Sub Model1200WithoutFirmwareEndsWithUploadFailed()
+        Login("N1200-Home", "admin12")
+        Wizard.rdxN12UpAll.Checked = True
+        Click("Button_next")
+        Assert.That(WaitFor(Function() Wizard.Label_Msg.Text = Strings.GetString("Initialization succeeded")), "no initialisation")
+        Click("Button_next")
+        Messages.Clear()
+        Click("Button_apply")
+        Assert.That(WaitFor(Function() Messages.Count = 2, 30))
+        Assert.That(Messages(1), [Is].EqualTo(Strings.GetString("Firmware Upload Failed")))
+        Assert.That(WaitFor(Function() Wizard.Panel7_complete.Visible And Wizard.Button_End.Enabled))
+    End Sub
+
+    <Test>
+    Public Sub Model1200WithoutDisksStops()
+        Login("NE12-Empty", "admin13")
+        Assert.That(Messages, [Is].EqualTo({Strings.GetString("Please install hard disk drive first before continuing")}))
+        Assert.That(Wizard.Button_next.Enabled Or Wizard.rdxN12UpAll.Enabled Or Wizard.rdxN12Conf.Enabled, [Is].False)
+    End Sub
 End Class
