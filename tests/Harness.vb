@@ -140,6 +140,12 @@ Public Module Harness
         Application.DoEvents()
     End Sub
 
+    ' Runs one of frm_main's own private routines, as its event or caller would.
+    Public Sub Run(ByVal name As String, ByVal ParamArray args() As Object)
+        Wizard.GetType.GetMethod(name, BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(Wizard, args)
+        Application.DoEvents()
+    End Sub
+
     Public Function Rows() As List(Of ListViewItem)
         Return Ctl(Of ListView)("lvwNAS").Items.Cast(Of ListViewItem).ToList()
     End Function
@@ -153,7 +159,7 @@ Public Module Harness
     Public Sub SelectDevice(ByVal name As String)
         Dim list As ListView = Ctl(Of ListView)("lvwNAS")
         Rows().First(Function(row) row.SubItems(1).Text = name).Selected = True
-        GetType(Control).GetMethod("OnClick", BindingFlags.NonPublic Or BindingFlags.Instance).Invoke(list, {EventArgs.Empty})
+        Run("lvwNAS_Click", list, EventArgs.Empty)
     End Sub
 
     ' Discovery, then the login page with this password; waits until the login has its answer.

@@ -86,7 +86,7 @@ Public Class JobTests
         Login("N1200-Home", "admin12")
         Assert.That(Wizard.Panel_N12_Check.Visible)
         Assert.That(Wizard.cbxN12UserData.Enabled, [Is].False)
-        GetType(Control).GetMethod("OnClick", Reflection.BindingFlags.NonPublic Or Reflection.BindingFlags.Instance).Invoke(Wizard.LbN12UpAll, {EventArgs.Empty})
+        Run("LbN12UpAll_Click", Wizard.LbN12UpAll, EventArgs.Empty)
         Assert.That(Wizard.rdxN12UpAll.Checked And Wizard.cbxN12UserData.Enabled)
     End Sub
 
@@ -187,5 +187,48 @@ Public Class JobTests
         Login("NE12-Empty", "admin13")
         Assert.That(Messages, [Is].EqualTo({Strings.GetString("Please install hard disk drive first before continuing")}))
         Assert.That(Wizard.Button_next.Enabled Or Wizard.rdxN12UpAll.Enabled Or Wizard.rdxN12Conf.Enabled, [Is].False)
+    End Sub
+
+    ' Job 5: each bad value is refused with its message and the step stays.
+    <Test>
+    Public Sub NetworkStepRefusesBadValues()
+        Login("N4100-Backup", "admin41")
+        Dim refused = Function(box As TextBox, value As String) As String
+                          Dim good As String = box.Text
+                          box.Text = value
+                          Messages.Clear()
+                          Click("Button_next")
+                          box.Text = good
+                          Assert.That(Wizard.Panel3_network.Visible)
+                          Return Messages.Single()
+                      End Function
+        Assert.That(refused(Wizard.tbNasName, "bad name"), [Is].EqualTo(Strings.GetString("HostNameOnly")))
+        Assert.That(refused(Wizard.tbNasName, "name-of-16-chars"), [Is].EqualTo(Strings.GetString("HostNameCharacters")))
+        Assert.That(refused(Wizard.tbNasName, ""), [Is].EqualTo(Strings.GetString("HostNameEmpty")))
+        Assert.That(refused(Wizard.IPBox, "192.168.1.256"), [Is].EqualTo(Strings.GetString("IP") & " " & Strings.GetString("FormatIncorrect")))
+        Assert.That(refused(Wizard.GWBox, "192.168.1"), [Is].EqualTo(Strings.GetString("Gateway") & " " & Strings.GetString("FormatIncorrect")))
+        Assert.That(refused(Wizard.DNSBox, "192.168.1.1" & vbCrLf & "dns"), [Is].EqualTo(Strings.GetString("DNS") & " " & Strings.GetString("FormatIncorrect")))
+        Assert.That(refused(Wizard.IPBox, "192.168.50.20"), [Is].EqualTo(Strings.GetString("SameSegment")))
+    End Sub
+
+    ' Job 9 and the model branch: the Model5200 family skips services and disks both ways.
+    <Test>
+    Public Sub PrevGoesBackThroughTheStepsAsNextCame()
+        Login("N4100-Backup", "admin41")
+        Click("Button_next")
+        Click("Button_next")
+        Click("Button_next")
+        Assert.That(Wizard.Panel6_changepw.Visible)
+        For Each panel As Panel In {Wizard.Panel5_hd, Wizard.Panel4_service, Wizard.Panel3_network}
+            Click("Button_prev")
+            Assert.That(panel.Visible And Wizard.Panel6_changepw.Visible = False, panel.Name)
+        Next
+        CloseWizard()
+
+        Login("N5200-Office", "admin52")
+        Click("Button_next")
+        Assert.That(Wizard.Panel6_changepw.Visible And Page = 6)
+        Click("Button_prev")
+        Assert.That(Wizard.Panel3_network.Visible And Page = 3)
     End Sub
 End Class
