@@ -42,7 +42,8 @@ Partial Public Class frm_main
                     attr_response = 0
                     Select Case Page
                         Case 1
-
+                            ' The row is added on the UI thread, as controls must be.
+                            Me.Invoke(Sub()
                             ' NAS_NO is both the key here and the index of the row added below, so
                             ' it must equal the row count before the add.
                             discover_hash.Add(NAS_NO, rec_data)
@@ -104,7 +105,7 @@ Partial Public Class frm_main
                                 End If
                             End If
                             NAS_NO = NAS_NO + 1
-
+                                      End Sub)
                             rec_data.Initialize()
                             NewInitialize()
                         Case 2
