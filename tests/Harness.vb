@@ -20,6 +20,11 @@ Public Module Harness
     ' Started as a program by a test, the test assembly plays a job that ends the wizard's process.
     Public Function Main(ByVal args() As String) As Integer
         Select Case args(0)
+            Case "Main"
+                StartWatcher()
+                setup_wizard.Main()
+                Console.WriteLine(String.Join(vbLf, Messages))
+                Return 0
             Case "StartBrowser"
                 Discover()
                 SelectDevice("N5200-Office")
@@ -37,15 +42,23 @@ Public Module Harness
         Return 2
     End Function
 
-    ' Plays a job in a child process with the browser stand-in on PATH; returns what the browser got.
-    Public Function Play(ByVal ParamArray args() As String) As String
-        Dim log As String = Path.GetTempFileName()
-        Dim info As New ProcessStartInfo("mono", "SetupWizard.Tests.exe " & String.Join(" ", args))
+    ' Starts the test assembly as a program that plays a job, with the browser stand-in on PATH.
+    Public Function Child(ByVal args As String, ByVal log As String) As Process
+        ' tests/run copies the runtime under the program's name, which Mono then reports for the process.
+        Dim info As New ProcessStartInfo(Path.Combine(AppDomain.CurrentDomain.BaseDirectory, "SetupWizard.Tests"), "SetupWizard.Tests.exe " & args)
         info.UseShellExecute = False
+        info.RedirectStandardOutput = True
         info.WorkingDirectory = AppDomain.CurrentDomain.BaseDirectory
         info.EnvironmentVariables("IEXPLORE_LOG") = log
         info.EnvironmentVariables("PATH") = RepoPath("stubs") & ":" & Environment.GetEnvironmentVariable("PATH")
-        Dim child As Process = Process.Start(info)
+        Return Process.Start(info)
+    End Function
+
+    ' Plays a job in a child process; returns what the browser got.
+    Public Function Play(ByVal ParamArray args() As String) As String
+        Dim log As String = Path.GetTempFileName()
+        Dim child As Process = Harness.Child(String.Join(" ", args), log)
+        child.StandardOutput.ReadToEnd()
         Assert.That(child.WaitForExit(90000), "the program did not end")
         Assert.That(child.ExitCode, [Is].EqualTo(0))
         Return File.ReadAllText(log).Trim()
@@ -90,15 +103,19 @@ Public Module Harness
         get_reg_key()
         Thread.CurrentThread.CurrentUICulture = New Globalization.CultureInfo(strLocalization)
         get_ip()
+        StartWatcher()
+        Wizard = New frm_main
+        Wizard.Show()
+        Return Wizard
+    End Function
+
+    Private Sub StartWatcher()
         Messages.Clear()
         Answer = DialogResult.OK
         Watcher = New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler Watcher.Tick, AddressOf Watch
         Watcher.Start()
-        Wizard = New frm_main
-        Wizard.Show()
-        Return Wizard
-    End Function
+    End Sub
 
     Public Sub CloseWizard()
         If Watcher IsNot Nothing Then Watcher.Dispose()

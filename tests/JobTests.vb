@@ -27,6 +27,22 @@ Public Class JobTests
     End Sub
 
     <Test>
+    Public Sub ASecondCopyStopsWithAppRunning()
+        Dim first As Diagnostics.Process = Child("Main", IO.Path.GetTempFileName())
+        Try
+            Threading.Thread.Sleep(3000)
+            Dim second As Diagnostics.Process = Child("Main", IO.Path.GetTempFileName())
+            Dim stopped As Boolean = second.WaitForExit(30000)
+            If Not stopped Then second.Kill()
+            Assert.That(stopped, "the second copy did not stop")
+            Assert.That(second.StandardOutput.ReadToEnd().Trim(), [Is].EqualTo(Strings.GetString("AppRunning")))
+            Assert.That(first.HasExited, [Is].False)
+        Finally
+            first.Kill()
+        End Try
+    End Sub
+
+    <Test>
     Public Sub DiscoveryListsEachDeviceOnceWithItsValues()
         Discover()
         Assert.That(Rows().Select(Function(r) r.SubItems(1).Text), [Is].EquivalentTo({"N5200-Office", "N4100-Backup", "N1200-Home", "NE12-Empty"}))
