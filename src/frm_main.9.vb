@@ -105,7 +105,7 @@ Partial Public Class frm_main
                                 End If
                             End If
                             NAS_NO = NAS_NO + 1
-                                      End Sub)
+                            End Sub)
                             rec_data.Initialize()
                             NewInitialize()
                         Case 2

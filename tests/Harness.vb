@@ -191,3 +191,19 @@ Public Module Harness
         WaitFor(Function() set_init = 2 Or Messages.Count > 0)
     End Sub
 End Module
+
+' Each test runs against a freshly started device stand-in, and closes the wizard it opened.
+<Apartment(Threading.ApartmentState.STA)>
+Public MustInherit Class DeviceTests
+
+    <SetUp>
+    Public Sub StartDevicesBeforeEach()
+        StartDevices()
+    End Sub
+
+    <TearDown>
+    Public Sub CloseAfterEach()
+        CloseWizard()
+        StopDevices()
+    End Sub
+End Class

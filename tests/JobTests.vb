@@ -1,17 +1,6 @@
 ' The jobs, through frm_main as Main joins it, against the device stand-in.
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class JobTests
-
-    <SetUp>
-    Public Sub StartDevicesBeforeEach()
-        StartDevices()
-    End Sub
-
-    <TearDown>
-    Public Sub CloseAfterEach()
-        CloseWizard()
-        StopDevices()
-    End Sub
+<TestFixture>
+Public Class JobTests : Inherits DeviceTests
 
     <Test>
     Public Sub StartShowsTheMainWindowAfterTheWelcome()

@@ -1,17 +1,6 @@
 ' The rules and error paths that the jobs rest on, through frm_main against the device stand-in.
-<TestFixture, Apartment(Threading.ApartmentState.STA)>
-Public Class RuleTests
-
-    <SetUp>
-    Public Sub StartDevicesBeforeEach()
-        StartDevices()
-    End Sub
-
-    <TearDown>
-    Public Sub CloseAfterEach()
-        CloseWizard()
-        StopDevices()
-    End Sub
+<TestFixture>
+Public Class RuleTests : Inherits DeviceTests
 
     ' The RAID choices that the number of disks allows; an existing array keeps its type.
     <Test>
