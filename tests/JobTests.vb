@@ -38,6 +38,8 @@ Public Class JobTests : Inherits DeviceTests
         Dim row As ListViewItem = Rows().First(Function(r) r.SubItems(1).Text = "N4100-Backup")
         Assert.That(row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(2).Select(Function(s) s.Text),
                     [Is].EqualTo({"192.168.1.41", "00-14-FD-41-00-02", "192.168.1.1", "255.255.255.0", "192.168.1.255", "192.168.1.1 , 192.168.1.2", "LAN1", "N4100", "2.01.05"}))
+        ' The same device answering again is not listed twice.
+        Assert.That(rece_packet_parser(CType(discover_hash(0), Byte())), [Is].EqualTo(0))
         ' With several devices, Next waits for a row to be chosen.
         Assert.That(Wizard.Button_next.Enabled, [Is].False)
         SelectDevice("N4100-Backup")
