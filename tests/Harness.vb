@@ -6,12 +6,11 @@ Imports Microsoft.Win32
 
 ''' <summary>
 ''' Runs the wizard's own classes as Main joins them, against the device stand-in, under a display.
-''' Message boxes are answered (Answer) and their texts kept in Messages.
+''' Message boxes are answered OK and their texts kept in Messages.
 ''' </summary>
 Public Module Harness
     Public Wizard As frm_main
     Public Messages As New List(Of String)
-    Public Answer As DialogResult = DialogResult.OK
     Public FtpRoot As String
     Public Strings As New Resources.ResourceManager("SetupWizard.LocStrings", GetType(frm_main).Assembly)
     Private Devices As Process
@@ -111,7 +110,6 @@ Public Module Harness
 
     Private Sub StartWatcher()
         Messages.Clear()
-        Answer = DialogResult.OK
         Watcher = New System.Windows.Forms.Timer With {.Interval = 100}
         AddHandler Watcher.Tick, AddressOf Watch
         Watcher.Start()
@@ -132,7 +130,7 @@ Public Module Harness
             If box.GetType.Name = "MessageBoxForm" AndAlso box.Tag Is Nothing Then
                 box.Tag = "answered"
                 Messages.Add(CStr(box.GetType.GetField("msgbox_text", BindingFlags.NonPublic Or BindingFlags.Instance).GetValue(box)))
-                box.DialogResult = Answer
+                box.DialogResult = DialogResult.OK
             End If
         Next
     End Sub
@@ -187,7 +185,6 @@ Public Module Harness
         Ctl(Of TextBox)("txtUserID").Text = "admin"
         Ctl(Of TextBox)("txtUserPWD").Text = password
         Click("Button_next")
-        WaitFor(Function() Ctl(Of TextBox)("txtUserPWD").Enabled And Not Ctl(Of Panel)("Panel2_login").Visible Or Messages.Count > 0 Or set_init = 2)
         WaitFor(Function() set_init = 2 Or Messages.Count > 0)
     End Sub
 End Module
