@@ -296,7 +296,10 @@ Partial Public Class frm_main
     End Function
     Public Sub start_upload()
         Try
-            If UploadFile() Then
+            Dim uploaded As Boolean = UploadFile()
+            ' The upload runs on its own thread; the result is shown on the UI thread, as controls must be.
+            Me.Invoke(Sub()
+            If uploaded Then
                 Label_Msg.Text = MyResMgr.GetString("Firmware Upload Succeeded")
                 Upload_Fail = False
             Else
@@ -307,6 +310,7 @@ Partial Public Class frm_main
                 Panel_upload.Visible = False
                 page7()
             End If
+            End Sub)
         Catch ex As Exception
 
         End Try

@@ -183,10 +183,16 @@ Public Class JobTests : Inherits DeviceTests
         Assert.That(WaitFor(Function() Wizard.Label_Msg.Text = Strings.GetString("Initialization succeeded")), "no initialisation")
         Click("Button_next")
         Messages.Clear()
-        Click("Button_apply")
-        Assert.That(WaitFor(Function() Messages.Count = 2, 30))
-        Assert.That(Messages(1), [Is].EqualTo(Strings.GetString("Firmware Upload Failed")))
-        Assert.That(WaitFor(Function() Wizard.Panel7_complete.Visible And Wizard.Button_End.Enabled))
+        ' The upload runs on its own thread; a control it touched directly would throw here.
+        Control.CheckForIllegalCrossThreadCalls = True
+        Try
+            Click("Button_apply")
+            Assert.That(WaitFor(Function() Messages.Count = 2, 30))
+            Assert.That(Messages(1), [Is].EqualTo(Strings.GetString("Firmware Upload Failed")))
+            Assert.That(WaitFor(Function() Wizard.Panel7_complete.Visible And Wizard.Button_End.Enabled))
+        Finally
+            Control.CheckForIllegalCrossThreadCalls = False
+        End Try
     End Sub
 
     <Test>
