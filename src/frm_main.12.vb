@@ -374,6 +374,7 @@ Partial Public Class frm_main
             hd_hash.Clear()
             set_hash.Clear()
             discover_hash.Clear()
+            ChkPkQ.Clear()
             ' packet_rec runs before discover_send so that replies arriving right after the
             ' broadcast have a listener.
             packet_rec()

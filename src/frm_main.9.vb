@@ -19,9 +19,14 @@ Partial Public Class frm_main
             rec_data = Rec_UdpClient.Receive(RemoteIpEndPoint)
             Dim is_same As Boolean
             is_same = False
-            If Not ChkPkQ.Contains(rec_data) Then
+            ' A datagram equal in content to one of the last 64 received is a duplicate: it is skipped,
+            ' and listening goes on.
+            If Not ChkPkQ.Cast(Of Byte()).Any(Function(q) q.SequenceEqual(rec_data)) Then
                 ChkPkQ.Enqueue(rec_data)
+                If ChkPkQ.Count > 64 Then ChkPkQ.Dequeue()
                 is_same = True
+            Else
+                NewInitialize()
             End If
             Dim i As Integer
             ' While Timer11 runs, the one-reply latch below is cleared so every reply is

@@ -33,7 +33,19 @@ Public Class JobTests : Inherits DeviceTests
 
     <Test>
     Public Sub DiscoveryListsEachDeviceOnceWithItsValues()
-        Discover()
+        OpenWizard()
+        Assert.That(WaitFor(Function() Rows().Count = 4))
+        ' A datagram received twice is skipped, and listening goes on to the next one.
+        Dim reply As Byte() = CType(CType(discover_hash(0), Byte()).Clone(), Byte())
+        Dim kept As Integer = Wizard.ChkPkQ.Count
+        Using udp As New Net.Sockets.UdpClient
+            udp.Send(reply, reply.Length, "127.0.0.1", 11001)
+            reply(8) = 1
+            udp.Send(reply, reply.Length, "127.0.0.1", 11001)
+        End Using
+        Assert.That(WaitFor(Function() CType(Wizard.ChkPkQ.ToArray().Last(), Byte())(8) = 1, 5), "listening ended")
+        Assert.That(Wizard.ChkPkQ.Count, [Is].EqualTo(kept + 1))
+        Assert.That(WaitFor(Function() Ctl(Of Button)("Button_reload").Enabled), "discovery did not end")
         Assert.That(Rows().Select(Function(r) r.SubItems(1).Text), [Is].EquivalentTo({"N5200-Office", "N4100-Backup", "N1200-Home", "NE12-Empty"}))
         Dim row As ListViewItem = Rows().First(Function(r) r.SubItems(1).Text = "N4100-Backup")
         Assert.That(row.SubItems.Cast(Of ListViewItem.ListViewSubItem).Skip(2).Select(Function(s) s.Text),
