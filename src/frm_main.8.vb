@@ -343,6 +343,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -365,6 +366,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -384,6 +386,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -404,6 +407,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -422,6 +426,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -441,6 +446,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -459,6 +465,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -478,6 +485,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -497,6 +505,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -516,6 +525,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
@@ -535,6 +545,7 @@ Partial Public Class frm_main
             UDP.Close()
 
         Catch ex As Exception
+            UDP.Close()
             Console.WriteLine(ex.Message)
 
         End Try
