@@ -39,10 +39,10 @@ Partial Public Class frm_main
     Public ThreadReceive As Thread
     Public hd_check As Integer = 0
     ''' <summary>
-    ''' This is captured once, when the form is built. It is the working directory, which need not
-    ''' be the executable's folder, and later directory changes do not update it.
+    ''' The program's own folder, where its pictures and the Firmware folder lie, whatever the
+    ''' working directory.
     ''' </summary>
-    Dim path As String = Directory.GetCurrentDirectory()
+    Dim path As String = AppDomain.CurrentDomain.BaseDirectory
     '---------------------------------
 #End Region
 #Region "Language Setting"

@@ -10,9 +10,9 @@ Imports System.Threading
 Public Class frm_welcome
 
     ''' <summary>
-    ''' Read once at construction, and the image paths below resolve against it.
+    ''' The program's own folder, and the image paths below resolve against it.
     ''' </summary>
-    Dim path As String = System.IO.Directory.GetCurrentDirectory
+    Dim path As String = AppDomain.CurrentDomain.BaseDirectory
     Dim MyResMgr As New Resources.ResourceManager("SetupWizard.LocStrings", GetType(frm_welcome).Module.Assembly)
     Dim time_count As Integer = 0
 
