@@ -93,6 +93,8 @@ Partial Public Class frm_main
                                     lvwNAS.Items.Item(NAS_NO).SubItems.Add(MyResMgr.GetString("LAN1"))
                                 ElseIf rec_hash(AttrMap(Net_Device)) = "eth1" Then
                                     lvwNAS.Items.Item(NAS_NO).SubItems.Add(MyResMgr.GetString("LAN2"))
+                                Else
+                                    lvwNAS.Items.Item(NAS_NO).SubItems.Add(rec_hash(AttrMap(Net_Device)))
                                 End If
                             Else
                                 lvwNAS.Items.Item(NAS_NO).SubItems.Add("Old Version")
