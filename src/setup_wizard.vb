@@ -271,6 +271,7 @@ Module setup_wizard
             Model3200 = rks2.GetValue("Model3200")
             BroadcastIP = rks2.GetValue("BroadcastIP")
 
+            rks2.Close()
             rk.Close()
 
             If Not Manufacturer Is Nothing Then
@@ -395,6 +396,7 @@ Module setup_wizard
                         Next
                     End If
                     For j = 0 To ipaddr.Length - 1
+                        If i > UBound(ip_array) Then ReDim Preserve ip_array(i)
                         ip_array(i) = (ips("IPAddress")(j)).ToString
                         i += 1
                     Next
@@ -1280,10 +1282,10 @@ Module setup_wizard
             Next
 
 
-            For i = 0 To 15
+            For i = 0 To UBound(ip_array)
                 If remote_ip_str = ip_array(i) Then
                     Exit For
-                ElseIf i = 15 Then
+                ElseIf i = UBound(ip_array) Then
                     'exit all Parser
                     rece_packet_parser = 0
                     Exit Function
