@@ -317,7 +317,7 @@ Partial Public Class frm_main
 
                 If cbxtime.Checked = True Then
                     dTime = Now
-                    year_time = CType(System.DateTime.Now.Year, Short)
+                    year_time = CType(dTime.Year, Short)
 
                     ' BitConverter uses machine byte order, so on little-endian Windows the low
                     ' byte of the year goes into attr_time(0).
@@ -325,11 +325,11 @@ Partial Public Class frm_main
 
                     setup_wizard.attr_time(0) = year_time_byte(0)
                     setup_wizard.attr_time(1) = year_time_byte(1)
-                    setup_wizard.attr_time(2) = CType(System.DateTime.Now.Month, Byte)
-                    setup_wizard.attr_time(3) = CType(System.DateTime.Now.Day, Byte)
-                    setup_wizard.attr_time(4) = CType(System.DateTime.Now.Hour, Byte)
-                    setup_wizard.attr_time(5) = CType(System.DateTime.Now.Minute, Byte)
-                    setup_wizard.attr_time(6) = CType(System.DateTime.Now.Second, Byte)
+                    setup_wizard.attr_time(2) = CType(dTime.Month, Byte)
+                    setup_wizard.attr_time(3) = CType(dTime.Day, Byte)
+                    setup_wizard.attr_time(4) = CType(dTime.Hour, Byte)
+                    setup_wizard.attr_time(5) = CType(dTime.Minute, Byte)
+                    setup_wizard.attr_time(6) = CType(dTime.Second, Byte)
                     setup_wizard.attr_time(7) = 0
 
                     ' sync_time is 1 only when attr_time was just filled from the PC clock.
