@@ -170,15 +170,18 @@ Module modProgressBar
             ' the first mPW pixels are painted.
             gBrush = New LinearGradientBrush(New Rectangle(PgBrDimension, PgBrDimension, TheControl.Width - (PgBrDimension * 2), TheControl.Height - (PgBrDimension * 2)), bgc1, bgc2, GradientDirection)
             gPlace.FillRectangle(gBrush, PgBrDimension, PgBrDimension, mPW, TheControl.Height - (PgBrDimension * 2))
+            gBrush.Dispose()
         Else
             ForeBrush = New System.Drawing.SolidBrush(bgc1)
             gPlace.FillRectangle(ForeBrush, PgBrDimension, PgBrDimension, mPW, TheControl.Height - (PgBrDimension * 2))
+            ForeBrush.Dispose()
         End If
 
         ' The part right of the progress is painted with FillColor. BackColor1 or the gradient
         ' paints the progress itself.
         BackBrush1 = New System.Drawing.SolidBrush(fc)
         gPlace.FillRectangle(BackBrush1, mPW + PgBrDimension, PgBrDimension, (TheControl.Width - (PgBrDimension * 2)) - mPW, TheControl.Height - (PgBrDimension * 2))
+        BackBrush1.Dispose()
 
         ' The caption is drawn after both fills so it stays on top of them.
         If ShowProgressCaption Then
@@ -195,14 +198,21 @@ Module modProgressBar
                     ThePercent = (TheControl.Width / 2) - (TextWidth.Width / 2)
             End Select
             mPH = (TheControl.Height / 2) - (TextWidth.Height / 2)
-            gPlace.DrawString(Perc_Text, mFont, New System.Drawing.SolidBrush(fgc), ThePercent, mPH)
+            Using CaptionBrush As New System.Drawing.SolidBrush(fgc)
+                gPlace.DrawString(Perc_Text, mFont, CaptionBrush, ThePercent, mPH)
+            End Using
         End If
 
         ' The border is drawn last so the fills cannot cover it. Width and height minus 1 keep the
         ' outline inside the control.
         If ShowBorder Then
-            gPlace.DrawRectangle(New Pen(bc), 0, 0, TheControl.Width - 1, TheControl.Height - 1)
+            Using BorderPen As New Pen(bc)
+                gPlace.DrawRectangle(BorderPen, 0, 0, TheControl.Width - 1, TheControl.Height - 1)
+            End Using
         End If
+        ' The graphics and font hold GDI handles, so they are released once the bar is drawn.
+        gPlace.Dispose()
+        mFont.Dispose()
 
         On Error GoTo 0
         Exit Sub
