@@ -1,4 +1,0 @@
-Partial Public Class frm_main
-    Inherits System.Windows.Forms.Form
-
-End Class
