@@ -554,10 +554,10 @@ Partial Public Class frm_main
         Me.pbDiscovery.Location = CType(resources.GetObject("pbDiscovery.Location"), System.Drawing.Point)
         Me.pbDiscovery.Name = "pbDiscovery"
         Me.pbDiscovery.RightToLeft = CType(resources.GetObject("pbDiscovery.RightToLeft"), System.Windows.Forms.RightToLeft)
-        InitializeComponentPart2()
-        InitializeComponentPart3()
-        InitializeComponentPart4()
-        InitializeComponentPart5()
+        InitializeLoginAndNetwork()
+        InitializeServiceAndDisks()
+        InitializePasswordAndComplete()
+        InitializeInitModeAndForm()
     End Sub
 #End Region
 

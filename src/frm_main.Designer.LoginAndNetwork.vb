@@ -3,7 +3,7 @@ Partial Public Class frm_main
 
 #Region " Windows Form Designer generated code "
 
-    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponentPart2()
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeLoginAndNetwork()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frm_main))
         Me.pbDiscovery.Size = CType(resources.GetObject("pbDiscovery.Size"), System.Drawing.Size)
         Me.pbDiscovery.TabIndex = CType(resources.GetObject("pbDiscovery.TabIndex"), Integer)

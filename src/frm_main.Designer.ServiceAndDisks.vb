@@ -13,7 +13,7 @@ Partial Public Class frm_main
 
 
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart3()
+    Private Sub InitializeServiceAndDisks()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frm_main))
         '
         'lbIPaddress

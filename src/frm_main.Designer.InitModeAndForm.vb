@@ -1,7 +1,7 @@
 Partial Public Class frm_main
     Inherits System.Windows.Forms.Form
 
-    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeComponentPart5()
+    <System.Diagnostics.DebuggerStepThrough()> Private Sub InitializeInitModeAndForm()
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frm_main))
         Me.step_upgrade.SizeMode = CType(resources.GetObject("step_upgrade.SizeMode"), System.Windows.Forms.PictureBoxSizeMode)
         Me.step_upgrade.TabIndex = CType(resources.GetObject("step_upgrade.TabIndex"), Integer)

@@ -3,7 +3,7 @@ Partial Public Class frm_main
     Inherits System.Windows.Forms.Form
 
     <System.Diagnostics.DebuggerStepThrough()> _
-    Private Sub InitializeComponentPart4()
+    Private Sub InitializePasswordAndComplete()
 
         Dim resources As System.Resources.ResourceManager = New System.Resources.ResourceManager(GetType(frm_main))
 
