@@ -440,7 +440,7 @@ Module setup_wizard
     End Sub
     Public Sub add_attr_account()
 
-        Dim attr_name() As Byte = {&H3, &H0}
+        Dim attr_name() As Byte = Account
 
         attr_data_char = Encoding.ASCII.GetBytes(attr_Account)
 
@@ -468,7 +468,7 @@ Module setup_wizard
 
     Public Sub add_attr_password()
 
-        Dim attr_name() As Byte = {&H3, &H1}
+        Dim attr_name() As Byte = Password
         Dim len As Integer
         Dim i As Integer
 
@@ -499,7 +499,7 @@ Module setup_wizard
     End Sub
 
     Public Sub add_attr_cmd(ByVal config)
-        Dim attr_name() As Byte = {&H0, &H0}
+        Dim attr_name() As Byte = Command
         Dim len As Integer
         Dim i As Integer
         len = attr_len + 6
@@ -528,7 +528,7 @@ Module setup_wizard
         Dim len As Integer
         Dim i As Integer
 
-        Dim attr_name() As Byte = {&H2, &H1}
+        Dim attr_name() As Byte = NAS_Name
 
         len = attr_len + 6
 
@@ -557,7 +557,7 @@ Module setup_wizard
     End Sub
 
     Public Sub add_attr_net_mode()
-        Dim attr_name() As Byte = {&H1, &H0}
+        Dim attr_name() As Byte = Net_Mode
         Dim len As Integer
         Dim i As Integer
 
@@ -584,7 +584,7 @@ Module setup_wizard
 
     Public Sub add_attr_ip()
 
-        Dim attr_name() As Byte = {&H1, &H2}
+        Dim attr_name() As Byte = IP
         Dim len As Integer
         Dim i As Integer
 
@@ -616,7 +616,7 @@ Module setup_wizard
 
     Public Sub add_attr_gateway()
 
-        Dim attr_name() As Byte = {&H1, &H3}
+        Dim attr_name() As Byte = Gateway
         Dim len As Integer
         Dim i As Integer
 
@@ -648,7 +648,7 @@ Module setup_wizard
     End Sub
 
     Public Sub add_attr_netmask()
-        Dim attr_name() As Byte = {&H1, &H4}
+        Dim attr_name() As Byte = Netmask
         Dim len As Integer
         Dim i As Integer
 
@@ -681,7 +681,7 @@ Module setup_wizard
 
     Public Sub add_attr_dns()
 
-        Dim attr_name() As Byte = {&H1, &H6}
+        Dim attr_name() As Byte = DNSs
         Dim len As Integer
         Dim i As Integer
 
@@ -714,7 +714,7 @@ Module setup_wizard
 
     Public Sub add_attr_time()
 
-        Dim attr_name() As Byte = {&H2, &H5}
+        Dim attr_name() As Byte = Time
         Dim len As Integer
         Dim i As Integer
 
@@ -747,7 +747,7 @@ Module setup_wizard
 
     Public Sub add_attr_ftp()
 
-        Dim attr_name() As Byte = {&H6, &H0}
+        Dim attr_name() As Byte = FTP
         Dim len As Integer
         Dim i As Integer
 
@@ -776,7 +776,7 @@ Module setup_wizard
 
     Public Sub add_attr_itune()
 
-        Dim attr_name() As Byte = {&H7, &H0}
+        Dim attr_name() As Byte = iTune
         Dim len As Integer
         Dim i As Integer
 
@@ -804,7 +804,7 @@ Module setup_wizard
     End Sub
 
     Public Sub add_attr_raid_type()
-        Dim attr_name() As Byte = {&H5, &H0}
+        Dim attr_name() As Byte = RAID_Type
         Dim len As Integer
         Dim i As Integer
 
@@ -894,7 +894,7 @@ Module setup_wizard
     End Sub
 
     Public Sub add_upgrade_func(ByVal config)
-        Dim attr_name() As Byte = {&HB, &H0}
+        Dim attr_name() As Byte = Upgrade_Function
         Dim len As Integer
         Dim i As Integer
         len = attr_len + 6
@@ -922,7 +922,7 @@ Module setup_wizard
 
     Public Sub add_upgrade_mode()
 
-        Dim attr_name() As Byte = {&HB, &H4}
+        Dim attr_name() As Byte = Install_Mode
         Dim len As Integer
         Dim i As Integer
 
