@@ -167,7 +167,7 @@ Partial Public Class frm_main
                         ' On eth0, the fields are checked only for a fixed IP, and then all four
                         ' fields including DNS are checked. On any other device, IP and netmask
                         ' are always checked. ChkIP and ChkDNS return True for bad input.
-                        If rec_hash(CInt(AttrMap(Net_Device))) = "eth0" Then ' Check eth0 net connet
+                        If rec_hash(AttrMap(Net_Device)) = "eth0" Then ' Check eth0 net connet
                             If rbtnfip.Checked Then
                                 If (ChkIP(MyResMgr.GetString("IP"), IPBox.Text) = True) Or (ChkIP(MyResMgr.GetString("Netmask"), MaskBox.Text) = True) Or (ChkIP(MyResMgr.GetString("Gateway"), GWBox.Text) = True) Or (ChkDNS(DNSBox.Text) = True) Then
                                     Exit Sub

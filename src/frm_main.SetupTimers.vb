@@ -321,7 +321,7 @@ Partial Public Class frm_main
 
                     ' BitConverter uses machine byte order, so on little-endian Windows the low
                     ' byte of the year goes into attr_time(0).
-                    year_time_byte = BitConverter.GetBytes(CType(year_time, Short))
+                    year_time_byte = BitConverter.GetBytes(year_time)
 
                     setup_wizard.attr_time(0) = year_time_byte(0)
                     setup_wizard.attr_time(1) = year_time_byte(1)

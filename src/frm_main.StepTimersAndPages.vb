@@ -148,7 +148,7 @@ Partial Public Class frm_main
             Label_Msg.Text = MyResMgr.GetString("Format HDD")
             If attr_response = 1 Then
                 ' A format status of 0 means success. Any other value is treated as a failure.
-                If rec_hash.Item(CInt(AttrMap(Format_Status))) = 0 Then
+                If rec_hash.Item(AttrMap(Format_Status)) = 0 Then
                     ProgressBarCount.Value = 100
                     ProgressBar(PBXCount, 0, 100, ProgressBarCount.Value, True, HorizontalAlignment.Center, True)
                     attr_response = 0
@@ -193,7 +193,7 @@ Partial Public Class frm_main
             ProgressBar(PBXCount, 0, 100, ProgressBarCount.Value, True, HorizontalAlignment.Center, True)
             Label_Msg.Text = String.Format(MyResMgr.GetString("Rebooting {0}"), str_nas_name)
             If attr_response = 1 Then
-                attr_init_status = rec_hash.Item(CInt(AttrMap(Init_Status)))
+                attr_init_status = rec_hash.Item(AttrMap(Init_Status))
                 ' A status of 0 means initialization is still running. Resetting time_index
                 ' restarts the timeout window on every such reply, so a long initialization does
                 ' not time out while replies keep coming. The timer keeps running.
@@ -247,7 +247,7 @@ Partial Public Class frm_main
             ProgressBar(PBXCount, 0, 100, ProgressBarCount.Value, True, HorizontalAlignment.Center, True)
             Label_Msg.Text = MyResMgr.GetString("Start Installation")
             If attr_response = 1 Then
-                attr_install_status = rec_hash.Item(CInt(AttrMap(Install_Status)))
+                attr_install_status = rec_hash.Item(AttrMap(Install_Status))
                 If attr_install_status = 0 Then
                     attr_response = 0
                     time_index = 0

@@ -419,7 +419,7 @@ Module setup_wizard
 
         attr_data_char = Encoding.ASCII.GetBytes(Wizard_Version)
         attr_len = attr_data_char.Length
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To attr_len + 5)
 
@@ -446,7 +446,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To attr_len + 5)
 
@@ -478,7 +478,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -506,7 +506,7 @@ Module setup_wizard
 
         attr_data_binary = CByte(config)
         attr_len = 1
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -536,7 +536,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -562,9 +562,9 @@ Module setup_wizard
         Dim i As Integer
 
         len = attr_len + 6
-        attr_data_binary = CByte(attr_netmode)
+        attr_data_binary = attr_netmode
         attr_len = 1
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -594,7 +594,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -626,7 +626,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -658,7 +658,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -692,7 +692,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -724,7 +724,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -753,9 +753,9 @@ Module setup_wizard
 
         len = attr_len + 6
 
-        attr_data_binary = CByte(attr_ftp)
+        attr_data_binary = attr_ftp
         attr_len = 1
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -782,9 +782,9 @@ Module setup_wizard
 
         len = attr_len + 6
 
-        attr_data_binary = CByte(attr_itune)
+        attr_data_binary = attr_itune
         attr_len = 1
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -811,7 +811,7 @@ Module setup_wizard
         len = attr_len + 6
         attr_data_binary = attr_raid_type(0)
         attr_len = 1
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -841,7 +841,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -873,7 +873,7 @@ Module setup_wizard
 
         attr_len = attr_data_char.Length
 
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -901,7 +901,7 @@ Module setup_wizard
 
         attr_data_binary = CByte(config)
         attr_len = 1
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -929,7 +929,7 @@ Module setup_wizard
         len = attr_len + 6
         attr_data_binary = CByte(attr_install_mode - 1)
         attr_len = 1
-        attr_length = BitConverter.GetBytes(CInt(attr_len))
+        attr_length = BitConverter.GetBytes(attr_len)
 
         ReDim Preserve attribute(0 To len + attr_len + 5)
 
@@ -956,7 +956,7 @@ Module setup_wizard
 
         packet_len = attr_len + 6
 
-        packet_length = BitConverter.GetBytes(CInt(packet_len))
+        packet_length = BitConverter.GetBytes(packet_len)
 
         ReDim packet_data(0 To packet_len + 19)
         ReDim Send_ByteCommand(0 To packet_len + 21)
