@@ -331,7 +331,6 @@ Partial Public Class frm_main
     ''' tell whether the packet left.
     ''' </summary>
     Private Sub discover_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
@@ -339,7 +338,7 @@ Partial Public Class frm_main
             ' send_discover must run before Send, because the datagram is whatever
             ' Send_ByteCommand holds at that moment.
             send_discover()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -356,13 +355,12 @@ Partial Public Class frm_main
     ''' to GLOIP:GLOINTPORT.
     ''' </summary>
     Private Sub auth_req_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_auth_req()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -376,13 +374,12 @@ Partial Public Class frm_main
     ''' Same pattern, with send_info_req building the buffer. Failures are only logged.
     ''' </summary>
     Private Sub info_req_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_info_req()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -397,13 +394,12 @@ Partial Public Class frm_main
     ''' Same pattern, with send_cmd_net building the buffer.
     ''' </summary>
     Private Sub cmd_net_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_cmd_net()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -416,13 +412,12 @@ Partial Public Class frm_main
     ''' Same pattern, with send_cmd_serv building the buffer.
     ''' </summary>
     Private Sub cmd_serv_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_cmd_serv()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -436,13 +431,12 @@ Partial Public Class frm_main
     ''' Same pattern, with send_cmd_raid building the buffer.
     ''' </summary>
     Private Sub cmd_raid_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_cmd_raid()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -455,13 +449,12 @@ Partial Public Class frm_main
     ''' Same pattern, with send_cmd_secu building the buffer.
     ''' </summary>
     Private Sub cmd_secu_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_cmd_secu()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -475,13 +468,12 @@ Partial Public Class frm_main
     ''' Same pattern, with send_up_init building the buffer.
     ''' </summary>
     Private Sub up_init_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_up_init()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -495,13 +487,12 @@ Partial Public Class frm_main
     ''' Same pattern, with send_up_format building the buffer.
     ''' </summary>
     Private Sub up_format_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_up_format()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -515,13 +506,12 @@ Partial Public Class frm_main
     ''' Same pattern, with send_up_install building the buffer.
     ''' </summary>
     Private Sub up_install_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_up_install()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception
@@ -535,13 +525,12 @@ Partial Public Class frm_main
     ''' Send because the shared buffer holds only the latest command.
     ''' </summary>
     Private Sub chk_init_send()
-        Dim SendCNT As Integer
         Dim UDP As New UdpClient
         Try
 
             UDP.Connect(GLOIP, GLOINTPORT)
             send_chk_init()
-            SendCNT = UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
+            UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
 
         Catch ex As Exception

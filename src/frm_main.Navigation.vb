@@ -105,7 +105,6 @@ Partial Public Class frm_main
                             Pic_deep.Location = stepN12.Location
                             MsgBox(MyResMgr.GetString("Need same segment"))
 
-                            Dim PcbChild As Object
                             ' The init request and its timer run only when attr_init_mode is 1.
                             ' With 0, only the counter display is reset.
                             If attr_init_mode = 1 Then
@@ -115,11 +114,7 @@ Partial Public Class frm_main
                                 time_index = 0
                                 time_wait = timewait_init
                                 ProgressBarCount.Visible = False
-                                PcbChild = Me.PBXCount
-                                ProgressBar(PcbChild, 0, 100, 0, True, HorizontalAlignment.Center, True)
-                                ' ProgressBar receives the control through PcbChild, and the
-                                ' result is written back to PBXCount.
-                                Me.PBXCount = PcbChild
+                                ProgressBar(Me.PBXCount, 0, 100, 0, True, HorizontalAlignment.Center, True)
                                 Me.PBXCount.Visible = False
                                 ProgressBarCount.Value = 0
                                 Timer8.Enabled = True 'start
@@ -399,10 +394,7 @@ Partial Public Class frm_main
                 ' time_discover.
                 pbDiscovery.Value += 20
             End If
-            Dim PcbChild
-            PcbChild = Me.PBxDiscovery
-            ProgressBar(PcbChild, 0, 100, pbDiscovery.Value, True, HorizontalAlignment.Center)
-            Me.PBxDiscovery = PcbChild
+            ProgressBar(Me.PBxDiscovery, 0, 100, pbDiscovery.Value, True, HorizontalAlignment.Center)
 
             If pbDiscovery.Value >= time_discover Then
                 ' Next and Button_bw are enabled only when NAS_NO is 1.

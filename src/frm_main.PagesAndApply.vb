@@ -410,11 +410,8 @@ Partial Public Class frm_main
                     status_net = MyResMgr.GetString("Pass")
                     IPBox.Text = str_ip
                     If cbxtime.Checked Then
-                        Dim time As DateTime
-                        time = Now
                         Dim nam As Int16
                         nam = Date.Now.Year
-                        Byte_Year = New Byte() {0, 0}
                         ' The year goes out as a 16-bit value in the machine's byte order (low
                         ' byte first on little-endian hosts). Month to second each fit in one
                         ' byte, and byte 7 is always zero.

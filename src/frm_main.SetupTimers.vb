@@ -25,8 +25,7 @@ Partial Public Class frm_main
                 ThreadReceive.Abort()
                 Rec_UdpClient.Close()
 
-                Dim hd_check_temp, hd_i, p_i As Integer
-                Dim str_temp As String
+                Dim hd_check_temp, p_i As Integer
                 Dim gone_point As Integer
                 hd_check_temp = 0
 
@@ -38,8 +37,7 @@ Partial Public Class frm_main
                         ' Timer5 send the RAID command only while it is above zero.
                         hd_check = hd_check + 1
 
-                        str_temp = MyResMgr.GetString("HD") & CStr(p_i)
-                        tvHD.Nodes.Add(str_temp)
+                        tvHD.Nodes.Add(MyResMgr.GetString("HD") & CStr(p_i))
 
                         ' Child nodes are attached by position, which matches the disk just added
                         ' only when tvHD held no nodes before this loop.
@@ -51,8 +49,6 @@ Partial Public Class frm_main
                     ' At most four disk slots are listed, even when hd_no is larger.
                     If p_i = 4 Then Exit For
                 Next
-                ' hd_i counts the listed disks; zero blocks the Model1200 path further down.
-                hd_i = hd_check_temp
                 If setup_wizard.rec_hash.ContainsKey(setup_wizard.AttrMap(setup_wizard.HTTP_Port)) Then
                     setup_wizard.httport = (CType(setup_wizard.rec_hash(setup_wizard.AttrMap(setup_wizard.HTTP_Port)), String))
                 End If
@@ -192,7 +188,7 @@ Partial Public Class frm_main
 
                     Pic_deep.Location = stepN12.Location
                     ' Without a disk neither upload choice is allowed and the user cannot go on.
-                    If hd_i = 0 Then
+                    If hd_check_temp = 0 Then
                         rdxN12UpAll.Enabled = False
                         rdxN12Conf.Enabled = False
                         Button_next.Enabled = False
@@ -451,10 +447,7 @@ Partial Public Class frm_main
 
 #Region "Timer5 is Check NetService"
     Private Sub Timer5_Tick(ByVal sender As Object, ByVal e As System.EventArgs) Handles Timer5.Tick
-        Dim NasModel As String
-
         Try
-            NasModel = setup_wizard.Check_Model(setup_wizard.attr_nas_type)
             ' With steps of 10, this stage allows one and a half times as many ticks as Timer3.
             time_index = time_index + 10
 

@@ -24,8 +24,6 @@ Partial Public Class frm_main
         ' The empty Catch blocks here and below swallow every exception. A tick that throws leaves
         ' its timer running, and it simply tries again on the next tick.
         Try
-            Dim NAS_Model As String
-            NAS_Model = Check_Model(attr_nas_type)
             time_index = time_index + 10
             If attr_response = 1 Then
                 attr_response = 0
