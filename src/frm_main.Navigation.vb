@@ -287,9 +287,9 @@ Partial Public Class frm_main
                     Call page7()
 
             End Select
-            ' The net step is this increment plus any change made in the Case. For example, 273
-            ' plus this line moves from 3 to 6, 310 plus this line moves from 4 to 6, and 194 plus
-            ' this line leaves Page at 3.
+            ' The net step is this increment plus any change made in the Case. For example, Page += 2
+            ' on page 3 moves from 3 to 6, Page += 1 on page 4 moves from 4 to 6, and Page -= 1 for
+            ' the upgrade-mode choice leaves Page at 3.
             Page += 1
         Catch ex As Exception
 
