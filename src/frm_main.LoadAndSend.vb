@@ -35,7 +35,7 @@ Partial Public Class frm_main
             End If
             init()
             ' Discovery goes to the address set as BroadcastIP, when the settings hold one.
-            If strBroadcastIP <> "" Then GLOIP = IPAddress.Parse(strBroadcastIP)
+            If strBroadcastIP <> "" Then BroadcastIP = IPAddress.Parse(strBroadcastIP)
 
             Button_next.Enabled = False
             Button_reload.Enabled = False
@@ -334,7 +334,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             ' send_discover must run before Send, because the datagram is whatever
             ' Send_ByteCommand holds at that moment.
             send_discover()
@@ -352,13 +352,13 @@ Partial Public Class frm_main
 
     ''' <summary>
     ''' Same pattern as discover_send. send_auth_req fills Send_ByteCommand, then one datagram goes
-    ''' to GLOIP:GLOINTPORT.
+    ''' to BroadcastIP:DevicePort.
     ''' </summary>
     Private Sub auth_req_send()
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_auth_req()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
@@ -377,7 +377,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_info_req()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
@@ -397,7 +397,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_cmd_net()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
@@ -415,7 +415,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_cmd_serv()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
@@ -434,7 +434,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_cmd_raid()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
@@ -452,7 +452,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_cmd_secu()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
@@ -471,7 +471,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_up_init()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
@@ -490,7 +490,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_up_format()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
@@ -509,7 +509,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_up_install()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()
@@ -528,7 +528,7 @@ Partial Public Class frm_main
         Dim UDP As New UdpClient
         Try
 
-            UDP.Connect(GLOIP, GLOINTPORT)
+            UDP.Connect(BroadcastIP, DevicePort)
             send_chk_init()
             UDP.Send(Send_ByteCommand, Send_ByteCommand.Length)
             UDP.Close()

@@ -17,14 +17,14 @@ Partial Public Class frm_main
         Try
             Dim rec_data As Byte()
             rec_data = Rec_UdpClient.Receive(RemoteIpEndPoint)
-            Dim is_same As Boolean
-            is_same = False
+            Dim is_new As Boolean
+            is_new = False
             ' A datagram equal in content to one of the last 64 received is a duplicate: it is skipped,
             ' and listening goes on.
             If Not ChkPkQ.Cast(Of Byte()).Any(Function(q) q.SequenceEqual(rec_data)) Then
                 ChkPkQ.Enqueue(rec_data)
                 If ChkPkQ.Count > 64 Then ChkPkQ.Dequeue()
-                is_same = True
+                is_new = True
             Else
                 NewInitialize()
             End If
@@ -34,7 +34,7 @@ Partial Public Class frm_main
             If (Timer11.Enabled = True) Then
                 ChkPw = False
             End If
-            If is_same = True And ChkPw = False Then
+            If is_new = True And ChkPw = False Then
 
                 If (rece_packet_parser(rec_data) = 1) Then
                     ' While Timer7 runs, the first accepted reply sets the latch, and later
@@ -52,15 +52,15 @@ Partial Public Class frm_main
                             ' NAS_NO is both the key here and the index of the row added below, so
                             ' it must equal the row count before the add.
                             discover_hash.Add(NAS_NO, rec_data)
-                            Dim nas_infor_no As String
-                            nas_infor_no = NAS_NO + 1
+                            Dim nas_row_no As String
+                            nas_row_no = NAS_NO + 1
                             ' Left-pads the one-based number to 7 characters, so NAS_NO 0 gives
                             ' six spaces and "1", and NAS_NO 9 gives five spaces and "10".
                             For i = 0 To (5 - (NAS_NO + 1).ToString.Length)
-                                nas_infor_no = " " + nas_infor_no
+                                nas_row_no = " " + nas_row_no
                             Next
 
-                            lvwNAS.Items.Add(nas_infor_no)
+                            lvwNAS.Items.Add(nas_row_no)
 
                             lvwNAS.Items.Item(NAS_NO).SubItems.Add(rec_hash(AttrMap(NAS_Name)))
                             If show_SN Then lvwNAS.Items.Item(NAS_NO).SubItems.Add(rec_hash(AttrMap(Serial_NO)))
@@ -159,7 +159,7 @@ Partial Public Class frm_main
 
     Public Sub packet_rec()
         ' Binds the listening port once, then starts the first receive.
-        Rec_UdpClient = New UdpClient(LISINTPORT)
+        Rec_UdpClient = New UdpClient(ListenPort)
         ThreadReceive = New Thread(AddressOf ReceiveMessages)
         ThreadReceive.Start()
     End Sub

@@ -19,13 +19,13 @@ Partial Public Class frm_main
     ''' The limited broadcast address reaches every host on the local segment, but routers do not
     ''' forward it, so only devices on the same subnet can be found this way.
     ''' </summary>
-    Dim GLOIP As IPAddress = IPAddress.Parse("255.255.255.255")
+    Dim BroadcastIP As IPAddress = IPAddress.Parse("255.255.255.255")
     ''' <summary>
     ''' Ports must be 0 to 65535. IPEndPoint and UdpClient throw ArgumentOutOfRangeException outside
     ''' that range.
     ''' </summary>
-    Dim GLOINTPORT As Integer = 11000
-    Dim LISINTPORT As Integer = 11001
+    Dim DevicePort As Integer = 11000
+    Dim ListenPort As Integer = 11001
     Public Rec_UdpClient As New UdpClient()
     ''' <summary>
     ''' Any address with port 0 matches any sender. When passed ByRef to UdpClient.Receive, it is
