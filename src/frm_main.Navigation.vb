@@ -52,11 +52,11 @@ Partial Public Class frm_main
 
                 Case Is = 3
                     'check N12
-                    Dim NAS_Name As String = Check_Model(attr_nas_type)
+                    Dim NAS_Model As String = Check_Model(attr_nas_type)
 
                     ' The upgrade-mode choice is handled only once per pass. N12_select is set
                     ' afterwards, so the next Next on page 3 validates the host name instead.
-                    If NAS_Name = "Model1200" And Not N12_select Then
+                    If NAS_Model = "Model1200" And Not N12_select Then
                         If rdxN12Conf.Checked Then
                             attr_install_mode = 0
                         ElseIf rdxN12UpAll.Checked And Not cbxN12UserData.Checked Then

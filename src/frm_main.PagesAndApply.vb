@@ -410,12 +410,12 @@ Partial Public Class frm_main
                     status_net = MyResMgr.GetString("Pass")
                     IPBox.Text = str_ip
                     If cbxtime.Checked Then
-                        Dim nam As Int16
-                        nam = Date.Now.Year
+                        Dim year As Int16
+                        year = Date.Now.Year
                         ' The year goes out as a 16-bit value in the machine's byte order (low
                         ' byte first on little-endian hosts). Month to second each fit in one
                         ' byte, and byte 7 is always zero.
-                        Byte_Year = BitConverter.GetBytes(nam)
+                        Byte_Year = BitConverter.GetBytes(year)
                         attr_time(0) = Byte_Year(0)
                         attr_time(1) = Byte_Year(1)
                         attr_time(2) = Date.Now.Month

@@ -25,13 +25,13 @@ Partial Public Class frm_main
                 ThreadReceive.Abort()
                 Rec_UdpClient.Close()
 
-                Dim hd_check_temp, p_i As Integer
-                Dim gone_point As Integer
-                hd_check_temp = 0
+                Dim hd_listed, p_i As Integer
+                Dim step_gap As Integer
+                hd_listed = 0
 
                 For p_i = 1 To setup_wizard.hd_no
                     ' Slots whose "41" entry equals strSize0 are skipped, so tree node numbers
-                    ' (hd_check_temp) can differ from slot numbers (p_i).
+                    ' (hd_listed) can differ from slot numbers (p_i).
                     If Not setup_wizard.hd_hash("41" & CStr(p_i)) = strSize0 Then
                         ' hd_check is not reset here and keeps counting across calls. Timer4 and
                         ' Timer5 send the RAID command only while it is above zero.
@@ -41,10 +41,10 @@ Partial Public Class frm_main
 
                         ' Child nodes are attached by position, which matches the disk just added
                         ' only when tvHD held no nodes before this loop.
-                        tvHD.Nodes(hd_check_temp).Nodes.Add(setup_wizard.hd_hash("41" & CStr(p_i)))
-                        tvHD.Nodes(hd_check_temp).Nodes.Add(setup_wizard.hd_hash("42" & CStr(p_i)))
-                        tvHD.Nodes(hd_check_temp).Nodes.Add(setup_wizard.hd_hash("43" & CStr(p_i)))
-                        hd_check_temp = hd_check_temp + 1
+                        tvHD.Nodes(hd_listed).Nodes.Add(setup_wizard.hd_hash("41" & CStr(p_i)))
+                        tvHD.Nodes(hd_listed).Nodes.Add(setup_wizard.hd_hash("42" & CStr(p_i)))
+                        tvHD.Nodes(hd_listed).Nodes.Add(setup_wizard.hd_hash("43" & CStr(p_i)))
+                        hd_listed = hd_listed + 1
                     End If
                     ' At most four disk slots are listed, even when hd_no is larger.
                     If p_i = 4 Then Exit For
@@ -129,15 +129,15 @@ Partial Public Class frm_main
                     ' from y 168: step2 at 168, step3 at 240, step6 at 312.
                     y_point = 168
 
-                    gone_point = 72
+                    step_gap = 72
                     step2.Location = New System.Drawing.Point(x_point, y_point)
-                    step3.Location = New System.Drawing.Point(x_point, y_point + gone_point)
-                    step6.Location = New System.Drawing.Point(x_point, y_point + gone_point * 2)
+                    step3.Location = New System.Drawing.Point(x_point, y_point + step_gap)
+                    step6.Location = New System.Drawing.Point(x_point, y_point + step_gap * 2)
 
                     ' Labels sit 16 pixels right of their step markers, on the same row.
                     lbStep2.Location = New System.Drawing.Point(x_point + 16, y_point)
-                    lbStep3.Location = New System.Drawing.Point(x_point + 16, y_point + gone_point)
-                    lbStep6.Location = New System.Drawing.Point(x_point + 16, y_point + gone_point * 2)
+                    lbStep3.Location = New System.Drawing.Point(x_point + 16, y_point + step_gap)
+                    lbStep6.Location = New System.Drawing.Point(x_point + 16, y_point + step_gap * 2)
 
                     Pic_deep.Location = step3.Location
 
@@ -173,22 +173,22 @@ Partial Public Class frm_main
 
                     ' Here the upload-mode step is inserted after step2 and rows are 56 pixels
                     ' apart, e.g. step7 lands at y_point + 280.
-                    gone_point = 56
-                    step2.Location = New System.Drawing.Point(x_point, y_point + gone_point)
-                    stepN12.Location = New System.Drawing.Point(x_point, y_point + gone_point * 2)
-                    step3.Location = New System.Drawing.Point(x_point, y_point + gone_point * 3)
-                    step6.Location = New System.Drawing.Point(x_point, y_point + gone_point * 4)
-                    step7.Location = New System.Drawing.Point(x_point, y_point + gone_point * 5)
+                    step_gap = 56
+                    step2.Location = New System.Drawing.Point(x_point, y_point + step_gap)
+                    stepN12.Location = New System.Drawing.Point(x_point, y_point + step_gap * 2)
+                    step3.Location = New System.Drawing.Point(x_point, y_point + step_gap * 3)
+                    step6.Location = New System.Drawing.Point(x_point, y_point + step_gap * 4)
+                    step7.Location = New System.Drawing.Point(x_point, y_point + step_gap * 5)
 
-                    lbStep2.Location = New System.Drawing.Point(x_point + 16, y_point + gone_point)
-                    lbStep_upmode.Location = New System.Drawing.Point(x_point + 16, y_point + gone_point * 2)
-                    lbStep3.Location = New System.Drawing.Point(x_point + 16, y_point + gone_point * 3)
-                    lbStep6.Location = New System.Drawing.Point(x_point + 16, y_point + gone_point * 4)
-                    lbStep7.Location = New System.Drawing.Point(x_point + 16, y_point + gone_point * 5)
+                    lbStep2.Location = New System.Drawing.Point(x_point + 16, y_point + step_gap)
+                    lbStep_upmode.Location = New System.Drawing.Point(x_point + 16, y_point + step_gap * 2)
+                    lbStep3.Location = New System.Drawing.Point(x_point + 16, y_point + step_gap * 3)
+                    lbStep6.Location = New System.Drawing.Point(x_point + 16, y_point + step_gap * 4)
+                    lbStep7.Location = New System.Drawing.Point(x_point + 16, y_point + step_gap * 5)
 
                     Pic_deep.Location = stepN12.Location
                     ' Without a disk neither upload choice is allowed and the user cannot go on.
-                    If hd_check_temp = 0 Then
+                    If hd_listed = 0 Then
                         rdxN12UpAll.Enabled = False
                         rdxN12Conf.Enabled = False
                         Button_next.Enabled = False
