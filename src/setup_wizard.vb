@@ -226,14 +226,14 @@ Module setup_wizard
 
         Try
             'Initialize
-            Dim temp As New frm_main
+            Dim main_form As New frm_main
             Call get_reg_key()
             System.Threading.Thread.CurrentThread.CurrentUICulture = New System.Globalization.CultureInfo(strLocalization)
 
             Call get_ip()
 
-            temp.ShowDialog()
-            temp.Dispose()
+            main_form.ShowDialog()
+            main_form.Dispose()
 
         Catch ex As Exception
             Console.WriteLine(ex.Message)
@@ -260,18 +260,18 @@ Module setup_wizard
             aryModel1200 = strModel1200.Split(",")
             aryModel3200 = strModel3200.Split(",")
 
-            Dim rks2 As RegistryKey = rk.OpenSubKey("Software\\IP Storage")
+            Dim settings_key As RegistryKey = rk.OpenSubKey("Software\\IP Storage")
 
-            Manufacturer = rks2.GetValue("Manufacturer")
-            Localization = rks2.GetValue("Localization")
-            Model2100 = rks2.GetValue("Model2100")
-            Model4100 = rks2.GetValue("Model4100")
-            Model5200 = rks2.GetValue("Model5200")
-            Model1200 = rks2.GetValue("Model1200")
-            Model3200 = rks2.GetValue("Model3200")
-            BroadcastIP = rks2.GetValue("BroadcastIP")
+            Manufacturer = settings_key.GetValue("Manufacturer")
+            Localization = settings_key.GetValue("Localization")
+            Model2100 = settings_key.GetValue("Model2100")
+            Model4100 = settings_key.GetValue("Model4100")
+            Model5200 = settings_key.GetValue("Model5200")
+            Model1200 = settings_key.GetValue("Model1200")
+            Model3200 = settings_key.GetValue("Model3200")
+            BroadcastIP = settings_key.GetValue("BroadcastIP")
 
-            rks2.Close()
+            settings_key.Close()
             rk.Close()
 
             If Not Manufacturer Is Nothing Then
@@ -1238,7 +1238,7 @@ Module setup_wizard
         Dim high, lower As Byte
         Dim remote_ip_str As String
         Dim rec_hash_check As Integer
-        Dim attr_name3 As Short
+        Dim rev_attr_name As Short
         Dim check_macenum As DictionaryEntry
 
         Try
@@ -1340,7 +1340,7 @@ Module setup_wizard
 
                 rec_hash_check = 0
 
-                attr_name3 = BitConverter.ToInt16(rev_packet, j)
+                rev_attr_name = BitConverter.ToInt16(rev_packet, j)
                 j = j + 2
 
                 rev_length = BitConverter.ToInt32(rev_packet, j)
@@ -1352,7 +1352,7 @@ Module setup_wizard
                 Next
                 j = j + rev_length - 1
 
-                Select Case attr_name3
+                Select Case rev_attr_name
 
                     Case AttrMap(Response)
                         rev_value = CStr(rev_attr(0))
@@ -1529,7 +1529,7 @@ Module setup_wizard
                         rec_hash_check = 1
                 End Select
 
-                If attr_name3 = AttrMap(HD_Number) Then
+                If rev_attr_name = AttrMap(HD_Number) Then
                     hd_no += 1
 
                     attr_hd_number = CStr(rev_attr(0))
@@ -1593,13 +1593,13 @@ Module setup_wizard
 
                 If (rec_hash_check = 0) Then
                     If Debug Then
-                        If Not attr_name3 = AttrMap(Serial_NO) Then
-                            Console.Write(BitConverter.GetBytes(attr_name3).GetValue(0) & "," & BitConverter.GetBytes(attr_name3).GetValue(1) & " = ")
+                        If Not rev_attr_name = AttrMap(Serial_NO) Then
+                            Console.Write(BitConverter.GetBytes(rev_attr_name).GetValue(0) & "," & BitConverter.GetBytes(rev_attr_name).GetValue(1) & " = ")
                             Console.WriteLine(rev_value)
                         End If
                     End If
 
-                    rec_hash.Add(CInt(attr_name3), rev_value)
+                    rec_hash.Add(CInt(rev_attr_name), rev_value)
 
                 End If
 
