@@ -8,15 +8,15 @@ Public Class DirList : Inherits CollectionBase
         End Get
     End Property
 
-    Public Default ReadOnly Property Item(ByVal Instance As String) As DirFile
+    Public Default ReadOnly Property Item(ByVal FileName As String) As DirFile
         Get
-            Dim Iterator As Integer
+            Dim Position As Integer
 
             ' Linear scan, so when names repeat, the lowest index wins.
-            For Iterator = 0 To InnerList.Count - 1
-                If CType(InnerList.Item(Iterator), DirFile).Name = Instance _
+            For Position = 0 To InnerList.Count - 1
+                If CType(InnerList.Item(Position), DirFile).Name = FileName _
                         Then
-                    Return CType(InnerList.Item(Iterator), DirFile)
+                    Return CType(InnerList.Item(Position), DirFile)
                 End If
             Next
             ' Callers get Nothing rather than an exception when no entry has that name.
@@ -24,12 +24,12 @@ Public Class DirList : Inherits CollectionBase
         End Get
     End Property
 
-    Public ReadOnly Property Exists(ByVal Instance As String) As Boolean
+    Public ReadOnly Property Exists(ByVal FileName As String) As Boolean
         Get
-            Dim Container As DirFile
+            Dim Entry As DirFile
             ' Each entry is read through Name, so an entry of Nothing here would throw.
-            For Each Container In Me.InnerList
-                If (Container.Name = Instance) Then
+            For Each Entry In Me.InnerList
+                If (Entry.Name = FileName) Then
                     Return True
                 End If
             Next

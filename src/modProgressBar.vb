@@ -104,8 +104,8 @@ Module modProgressBar
 
         Dim PgBrDimension As Integer
         Dim Diff As Double
-        Dim ThePercent As Single
-        Dim TextWidth As SizeF
+        Dim CaptionX As Single
+        Dim TextSize As SizeF
         Dim Perc_Text As String
         Dim mFont As New Font(FontFamily.GenericSansSerif, 12)
         Dim gPlace As System.Drawing.Graphics = Nothing
@@ -185,21 +185,21 @@ Module modProgressBar
 
         ' The caption is drawn after both fills so it stays on top of them.
         If ShowProgressCaption Then
-            TextWidth = gPlace.MeasureString(Perc_Text, mFont)
+            TextSize = gPlace.MeasureString(Perc_Text, mFont)
 
             Select Case CaptionAlignment
                 Case HorizontalAlignment.Right
                     ' One pixel is kept clear of the right edge. Center places a 40-pixel caption
                     ' on a 200-pixel control at 80.
-                    ThePercent = TheControl.Width - TextWidth.Width - 1
+                    CaptionX = TheControl.Width - TextSize.Width - 1
                 Case HorizontalAlignment.Left
-                    ThePercent = 1
+                    CaptionX = 1
                 Case HorizontalAlignment.Center
-                    ThePercent = (TheControl.Width / 2) - (TextWidth.Width / 2)
+                    CaptionX = (TheControl.Width / 2) - (TextSize.Width / 2)
             End Select
-            mPH = (TheControl.Height / 2) - (TextWidth.Height / 2)
+            mPH = (TheControl.Height / 2) - (TextSize.Height / 2)
             Using CaptionBrush As New System.Drawing.SolidBrush(fgc)
-                gPlace.DrawString(Perc_Text, mFont, CaptionBrush, ThePercent, mPH)
+                gPlace.DrawString(Perc_Text, mFont, CaptionBrush, CaptionX, mPH)
             End Using
         End If
 
