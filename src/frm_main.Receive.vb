@@ -11,7 +11,7 @@ Partial Public Class frm_main
 
     ''' <summary>
     ''' Handles exactly one datagram per call; listening continues only where a branch calls
-    ''' NewInitialize, so an exception, or a reply on page 4, 5 or 6, ends it.
+    ''' ReceiveNext, so an exception, or a reply on page 4, 5 or 6, ends it.
     ''' </summary>
     Public Sub ReceiveMessages()
         Try
@@ -26,7 +26,7 @@ Partial Public Class frm_main
                 If ChkPkQ.Count > 64 Then ChkPkQ.Dequeue()
                 is_new = True
             Else
-                NewInitialize()
+                ReceiveNext()
             End If
             Dim i As Integer
             ' While Timer11 runs, the one-reply latch below is cleared so every reply is
@@ -114,16 +114,16 @@ Partial Public Class frm_main
                             NAS_NO = NAS_NO + 1
                             End Sub)
                             rec_data.Initialize()
-                            NewInitialize()
+                            ReceiveNext()
                         Case 2
                             attr_response = rec_hash(AttrMap(Response))
                             rec_data.Initialize()
-                            NewInitialize()
+                            ReceiveNext()
                         Case 3
                             attr_response = rec_hash(AttrMap(Response))
                             If Timer8.Enabled = True Then
                                 rec_data.Initialize()
-                                NewInitialize()
+                                ReceiveNext()
                             End If
                         Case 4
                             attr_response = rec_hash(AttrMap(Response))
@@ -134,22 +134,22 @@ Partial Public Class frm_main
                         Case 7
                             attr_response = rec_hash(AttrMap(Response))
                             rec_data.Initialize()
-                            NewInitialize()
+                            ReceiveNext()
                         Case 8
                             attr_response = rec_hash(AttrMap(Response))
                             rec_data.Initialize()
-                            NewInitialize()
+                            ReceiveNext()
                     End Select
                 Else
                     rec_data.Initialize()
-                    NewInitialize()
+                    ReceiveNext()
                 End If 'rece_packet_parser(rec_data) = 1
             End If
         Catch e As Exception
             Console.WriteLine(e.Message)
         End Try
     End Sub
-    Public Sub NewInitialize()
+    Public Sub ReceiveNext()
         ' Each received datagram is followed by a fresh thread that waits for the next one.
         ThreadReceive = New Thread(AddressOf ReceiveMessages)
         ThreadReceive.Start()
