@@ -410,19 +410,21 @@ Partial Public Class frm_main
                     status_net = MyResMgr.GetString("Pass")
                     IPBox.Text = str_ip
                     If cbxtime.Checked Then
+                        Dim time As DateTime
+                        time = Now
                         Dim year As Int16
-                        year = Date.Now.Year
+                        year = time.Year
                         ' The year goes out as a 16-bit value in the machine's byte order (low
                         ' byte first on little-endian hosts). Month to second each fit in one
                         ' byte, and byte 7 is always zero.
                         Byte_Year = BitConverter.GetBytes(year)
                         attr_time(0) = Byte_Year(0)
                         attr_time(1) = Byte_Year(1)
-                        attr_time(2) = Date.Now.Month
-                        attr_time(3) = Date.Now.Day
-                        attr_time(4) = Date.Now.Hour
-                        attr_time(5) = Date.Now.Minute
-                        attr_time(6) = Date.Now.Second
+                        attr_time(2) = time.Month
+                        attr_time(3) = time.Day
+                        attr_time(4) = time.Hour
+                        attr_time(5) = time.Minute
+                        attr_time(6) = time.Second
                         attr_time(7) = 0
                         sync_time = 1
                     Else
